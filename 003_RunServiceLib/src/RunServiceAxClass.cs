@@ -1,0 +1,66 @@
+using System.Runtime.InteropServices;
+using System.Runtime.CompilerServices;
+
+namespace RunServiceLib
+{
+    /// <summary>
+    /// Coclass wrapper; creation goes through the component's class factory by this Guid. FLicensed
+    /// marks the class as needing a license at creation. ComSourceInterfaces names the event
+    /// interface the runtime hooks up when handlers are added.
+    /// </summary>
+    [Guid("A6B78A5C-2A64-4E8F-9174-863EB2547ADA")]
+    [ClassInterface(ClassInterfaceType.None)]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed)]
+    [ComSourceInterfaces("RunServiceLib._IRunServiceAxEvents\0\0")]
+    [ComImport]
+    public class RunServiceAxClass : IRunServiceAx, RunServiceAx, _IRunServiceAxEvents_Event
+
+    {
+        /// <summary>
+        /// DispIds repeat those of IRunServiceAx; a mismatch would route late-bound calls to a
+        /// different method.
+        /// </summary>
+        [DispId(13)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void AcceptControls([In] int Flags, [In] bool Accept);
+
+        [DispId(14)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool CreateService();
+
+        /// <summary>
+        /// Parameter order and marshaling must stay identical to the interface declaration, since
+        /// both describe one vtable slot.
+        /// </summary>
+        [DispId(15)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool ChangeServiceConfig([In] [MarshalAs(UnmanagedType.BStr)] string DisplayName, [In] [MarshalAs(UnmanagedType.BStr)] string Description, [In] [MarshalAs(UnmanagedType.BStr)] string BinaryPathName, [In] [MarshalAs(UnmanagedType.BStr)] string LoadOrderGroup, [In] [MarshalAs(UnmanagedType.BStr)] string Dependencies, [In] [MarshalAs(UnmanagedType.BStr)] string ServiceStartName, [In] [MarshalAs(UnmanagedType.BStr)] string Password, [In] bool InteractWithDesktop, [In] int StartType);
+
+        [DispId(16)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool StartService();
+
+        /// <summary>
+        /// Attribute order does not matter; only the DispId value has to match.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(17)]
+        public virtual extern bool StopService();
+
+        [DispId(18)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool PauseService();
+
+        [DispId(19)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern bool Service();
+
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        [DispId(20)]
+        public virtual extern bool DeleteService();
+
+        [DispId(21)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+        public virtual extern void NewThreadService();
+    }
+}

@@ -1,0 +1,303 @@
+namespace RunServiceLib
+{
+	using System;
+	using System.Runtime.InteropServices;
+	using System.Collections;
+
+	# pragma warning disable 618
+
+	/// <summary>
+	/// Provides the .NET events of one COM event interface. Every event shares one connection point
+	/// and one list of sink helpers, with one helper per added handler.
+	/// </summary>
+	internal sealed class _IRunServiceAxEvents_EventProvider : RunServiceLib._IRunServiceAxEvents_Event, IDisposable
+	{
+		private UCOMIConnectionPointContainer m_ConnectionPointContainer;
+		private ArrayList m_aEventSinkHelpers;
+
+		private UCOMIConnectionPoint m_ConnectionPoint;
+
+		private void Init()
+		{
+			UCOMIConnectionPoint pCP = null;
+			Guid IID__IRunServiceAxEvents = new Guid(0x5837cf10, 0x993a, 0x4e9d, 0x86, 0x1c, 0xaa, 0x25, 0xa6, 0xe4, 0xb7, 0xd2);
+			// The connection point is looked up only on the first add, or on the first add after
+			// the last handler was removed.
+			m_ConnectionPointContainer.FindConnectionPoint(ref IID__IRunServiceAxEvents, out pCP);
+  
+			m_ConnectionPoint = pCP;
+
+			// Init runs only when there is no connection point, so a fresh list here never
+			// discards live helpers.
+			m_aEventSinkHelpers = new ArrayList();
+		}
+
+		public void add_OnServiceStart (_IRunServiceAxEvents_OnServiceStartEventHandler  handler)
+		{
+			// The lock keeps the list, the cookies and the connection point consistent while
+			// handlers are added and removed from several threads.
+			lock( this )
+			{
+				if( m_ConnectionPoint == null )
+				{
+					Init();
+				}
+
+				// Note : We need this helper object to keep track of cookies
+				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
+				int cookie = 0;
+
+				// Each handler gets its own registration with the component. The cookie returned
+				// here is the only way to cancel that registration later.
+				m_ConnectionPoint.Advise(helper, out cookie);
+				// Removal finds the helper by its delegate and then needs this cookie for
+				// Unadvise, so the cookie is stored on the helper.
+				helper.m_dwCookie = cookie;
+				helper.m_OnServiceStartDelegate  = handler;
+				m_aEventSinkHelpers.Add(helper);
+			}			
+		}
+
+		public void remove_OnServiceStart (_IRunServiceAxEvents_OnServiceStartEventHandler  handler)
+		{
+			lock( this )
+			{
+				// first, find the sink associated to the specified handler
+				int count = m_aEventSinkHelpers.Count;
+				// The count is read before RemoveAt. The loop breaks right after a removal, so the
+				// stale count is never used to index the shorter list.
+				for (int index=0; index < count; index++)
+				{
+					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
+					// Delegate equality compares target and method. A handler added twice has two
+					// helpers, and each remove drops only the first match.
+					if( helper.m_OnServiceStartDelegate  != null && helper.m_OnServiceStartDelegate.Equals(handler) )
+					{
+						// we found the sink, so let's remove it from the event
+						// and release it...
+						m_aEventSinkHelpers.RemoveAt(index);
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+
+						// if it was the last one, Dispose of everything...
+						if( count == 1 )
+						{
+							m_ConnectionPoint  = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			} // Lock(this)
+		}
+
+		public void add_OnServiceStop (_IRunServiceAxEvents_OnServiceStopEventHandler  handler)
+		{
+			lock( this )
+			{
+				if( m_ConnectionPoint == null )
+				{
+					Init();
+				}
+
+				// Note : We need this helper object to keep track of cookies
+				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
+				int cookie = 0;
+
+				m_ConnectionPoint.Advise(helper, out cookie);
+				helper.m_dwCookie = cookie;
+				helper.m_OnServiceStopDelegate  = handler;
+				m_aEventSinkHelpers.Add(helper);
+			}			
+		}
+
+		public void remove_OnServiceStop (_IRunServiceAxEvents_OnServiceStopEventHandler  handler)
+		{
+			lock( this )
+			{
+				// first, find the sink associated to the specified handler
+				int count = m_aEventSinkHelpers.Count;
+				for (int index=0; index < count; index++)
+				{
+					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if( helper.m_OnServiceStopDelegate  != null && helper.m_OnServiceStopDelegate.Equals(handler) )
+					{
+						// we found the sink, so let's remove it from the event
+						// and release it...
+						m_aEventSinkHelpers.RemoveAt(index);
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+
+						// if it was the last one, Dispose of everything...
+						if( count == 1 )
+						{
+							m_ConnectionPoint  = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			} // Lock(this)
+		}
+
+		public void add_OnParamChange (_IRunServiceAxEvents_OnParamChangeEventHandler  handler)
+		{
+			lock( this )
+			{
+				if( m_ConnectionPoint == null )
+				{
+					Init();
+				}
+
+				// Note : We need this helper object to keep track of cookies
+				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
+				int cookie = 0;
+
+				m_ConnectionPoint.Advise(helper, out cookie);
+				helper.m_dwCookie = cookie;
+				helper.m_OnParamChangeDelegate  = handler;
+				m_aEventSinkHelpers.Add(helper);
+			}			
+		}
+
+		public void remove_OnParamChange (_IRunServiceAxEvents_OnParamChangeEventHandler  handler)
+		{
+			lock( this )
+			{
+				// first, find the sink associated to the specified handler
+				int count = m_aEventSinkHelpers.Count;
+				for (int index=0; index < count; index++)
+				{
+					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if( helper.m_OnParamChangeDelegate  != null && helper.m_OnParamChangeDelegate.Equals(handler) )
+					{
+						// we found the sink, so let's remove it from the event
+						// and release it...
+						m_aEventSinkHelpers.RemoveAt(index);
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+
+						// if it was the last one, Dispose of everything...
+						if( count == 1 )
+						{
+							m_ConnectionPoint  = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			} // Lock(this)
+		}
+
+		public void add_OnUserEvent (_IRunServiceAxEvents_OnUserEventEventHandler  handler)
+		{
+			lock( this )
+			{
+				if( m_ConnectionPoint == null )
+				{
+					Init();
+				}
+
+				// Note : We need this helper object to keep track of cookies
+				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
+				int cookie = 0;
+
+				m_ConnectionPoint.Advise(helper, out cookie);
+				helper.m_dwCookie = cookie;
+				helper.m_OnUserEventDelegate  = handler;
+				m_aEventSinkHelpers.Add(helper);
+			}			
+		}
+
+		public void remove_OnUserEvent (_IRunServiceAxEvents_OnUserEventEventHandler  handler)
+		{
+			lock( this )
+			{
+				// first, find the sink associated to the specified handler
+				int count = m_aEventSinkHelpers.Count;
+				for (int index=0; index < count; index++)
+				{
+					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if( helper.m_OnUserEventDelegate  != null && helper.m_OnUserEventDelegate.Equals(handler) )
+					{
+						// we found the sink, so let's remove it from the event
+						// and release it...
+						m_aEventSinkHelpers.RemoveAt(index);
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+
+						// if it was the last one, Dispose of everything...
+						if( count == 1 )
+						{
+							m_ConnectionPoint  = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			} // Lock(this)
+		}
+
+		public void add_OnServicePause (_IRunServiceAxEvents_OnServicePauseEventHandler  handler)
+		{
+			lock( this )
+			{
+				if( m_ConnectionPoint == null )
+				{
+					Init();
+				}
+
+				// Note : We need this helper object to keep track of cookies
+				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
+				int cookie = 0;
+
+				m_ConnectionPoint.Advise(helper, out cookie);
+				helper.m_dwCookie = cookie;
+				helper.m_OnServicePauseDelegate  = handler;
+				m_aEventSinkHelpers.Add(helper);
+			}			
+		}
+
+		public void remove_OnServicePause (_IRunServiceAxEvents_OnServicePauseEventHandler  handler)
+		{
+			lock( this )
+			{
+				// first, find the sink associated to the specified handler
+				int count = m_aEventSinkHelpers.Count;
+				for (int index=0; index < count; index++)
+				{
+					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if( helper.m_OnServicePauseDelegate  != null && helper.m_OnServicePauseDelegate.Equals(handler) )
+					{
+						// we found the sink, so let's remove it from the event
+						// and release it...
+						m_aEventSinkHelpers.RemoveAt(index);
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+
+						// if it was the last one, Dispose of everything...
+						if( count == 1 )
+						{
+							m_ConnectionPoint  = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			} // Lock(this)
+		}
+
+		/// <summary>
+		/// The container must implement UCOMIConnectionPointContainer, or the cast throws
+		/// InvalidCastException. No connection point is looked up until a handler is added.
+		/// </summary>
+		public _IRunServiceAxEvents_EventProvider(Object container)
+		{
+			// Constructor of the _IRunServiceAxEvents_EventProvider
+			m_ConnectionPointContainer = (UCOMIConnectionPointContainer) container;
+		}
+
+		public void Dispose()
+		{
+			Finalize();
+			// Cleanup has just run, so the finalizer is suppressed to keep it from running a
+			// second time.
+			GC.SuppressFinalize(this);
+		}
+	}
+}
