@@ -12,6 +12,48 @@ namespace RunServiceLib
     [ComImport]
     public interface IRunServiceAx
     {
+        [DispId(1)]
+        string ServiceName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(2)]
+        string DisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(3)]
+        string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(4)]
+        string LoadOrderGroup { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(5)]
+        string Dependencies { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(6)]
+        string ServiceStartName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(7)]
+        string Password { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(8)]
+        int StartType { get; [param: In] set; }
+
+        [DispId(9)]
+        int AcceptedCommands { get; [param: In] set; }
+
+        [DispId(10)]
+        int ErrorControl { get; [param: In] set; }
+
+        [DispId(11)]
+        int ServiceCode { get; [param: In] set; }
+
+        [DispId(12)]
+        bool InteractWithDesktop { get; [param: In] set; }
+
+        [DispId(22)]
+        bool IsCreate { get; }
+
+        [DispId(23)]
+        int CurrentState { get; }
+
         /// <summary>
         /// Flags and Accept are passed to the component unchanged; this wrapper applies no rule to
         /// either.

@@ -16,6 +16,58 @@ namespace RunServiceLib
     public class RunServiceAxClass : IRunServiceAx, RunServiceAx, _IRunServiceAxEvents_Event
 
     {
+        [DispId(1)]
+        public virtual extern string ServiceName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(2)]
+        public virtual extern string DisplayName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(3)]
+        public virtual extern string Description { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(4)]
+        public virtual extern string LoadOrderGroup { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(5)]
+        public virtual extern string Dependencies { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(6)]
+        public virtual extern string ServiceStartName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(7)]
+        public virtual extern string Password { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr), In] set; }
+
+        [DispId(8)]
+        public virtual extern int StartType { get; [param: In] set; }
+
+        [DispId(9)]
+        public virtual extern int AcceptedCommands { get; [param: In] set; }
+
+        [DispId(10)]
+        public virtual extern int ErrorControl { get; [param: In] set; }
+
+        [DispId(11)]
+        public virtual extern int ServiceCode { get; [param: In] set; }
+
+        [DispId(12)]
+        public virtual extern bool InteractWithDesktop { get; [param: In] set; }
+
+        [DispId(22)]
+        public virtual extern bool IsCreate { get; }
+
+        [DispId(23)]
+        public virtual extern int CurrentState { get; }
+
+        public virtual extern event _IRunServiceAxEvents_OnServiceStartEventHandler OnServiceStart;
+
+        public virtual extern event _IRunServiceAxEvents_OnServiceStopEventHandler OnServiceStop;
+
+        public virtual extern event _IRunServiceAxEvents_OnParamChangeEventHandler OnParamChange;
+
+        public virtual extern event _IRunServiceAxEvents_OnUserEventEventHandler OnUserEvent;
+
+        public virtual extern event _IRunServiceAxEvents_OnServicePauseEventHandler OnServicePause;
+
         /// <summary>
         /// DispIds repeat those of IRunServiceAx; a mismatch would route late-bound calls to a
         /// different method.

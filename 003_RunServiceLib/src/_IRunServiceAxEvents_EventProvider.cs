@@ -282,6 +282,36 @@ namespace RunServiceLib
 			} // Lock(this)
 		}
 
+		event _IRunServiceAxEvents_OnServiceStartEventHandler _IRunServiceAxEvents_Event.OnServiceStart
+		{
+			add { add_OnServiceStart(value); }
+			remove { remove_OnServiceStart(value); }
+		}
+
+		event _IRunServiceAxEvents_OnServiceStopEventHandler _IRunServiceAxEvents_Event.OnServiceStop
+		{
+			add { add_OnServiceStop(value); }
+			remove { remove_OnServiceStop(value); }
+		}
+
+		event _IRunServiceAxEvents_OnParamChangeEventHandler _IRunServiceAxEvents_Event.OnParamChange
+		{
+			add { add_OnParamChange(value); }
+			remove { remove_OnParamChange(value); }
+		}
+
+		event _IRunServiceAxEvents_OnUserEventEventHandler _IRunServiceAxEvents_Event.OnUserEvent
+		{
+			add { add_OnUserEvent(value); }
+			remove { remove_OnUserEvent(value); }
+		}
+
+		event _IRunServiceAxEvents_OnServicePauseEventHandler _IRunServiceAxEvents_Event.OnServicePause
+		{
+			add { add_OnServicePause(value); }
+			remove { remove_OnServicePause(value); }
+		}
+
 		/// <summary>
 		/// The container must implement UCOMIConnectionPointContainer, or the cast throws
 		/// InvalidCastException. No connection point is looked up until a handler is added.
@@ -292,9 +322,32 @@ namespace RunServiceLib
 			m_ConnectionPointContainer = (UCOMIConnectionPointContainer) container;
 		}
 
+		~_IRunServiceAxEvents_EventProvider()
+		{
+			Cleanup();
+		}
+
+		/// <summary>
+		/// Shared by Dispose and the finalizer: unadvises every sink helper that is still advised
+		/// and drops the connection point.
+		/// </summary>
+		private void Cleanup()
+		{
+			lock( this )
+			{
+				if( m_ConnectionPoint != null )
+				{
+					foreach( _IRunServiceAxEvents_SinkHelper helper in m_aEventSinkHelpers )
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
+		}
+
 		public void Dispose()
 		{
-			Finalize();
+			Cleanup();
 			// Cleanup has just run, so the finalizer is suppressed to keep it from running a
 			// second time.
 			GC.SuppressFinalize(this);
