@@ -182,11 +182,11 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub AxRunServiceAx1_OnServiceStart(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AxRunServiceAx1_OnServiceStart(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxRunServiceAx1.OnServiceStart
 
     End Sub
 
-    Private Sub AxRunServiceAx1_OnServiceStop(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AxRunServiceAx1_OnServiceStop(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxRunServiceAx1.OnServiceStop
         Close()
     End Sub
 
