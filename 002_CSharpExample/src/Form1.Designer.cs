@@ -24,6 +24,7 @@ namespace CSharpExample
 			this.label7 = new System.Windows.Forms.Label();
 			this.timer1 = new System.Windows.Forms.Timer(this.components);
 			this.comboBox1 = new System.Windows.Forms.ComboBox();
+			this.groupBox3 = new System.Windows.Forms.GroupBox();
 			this.radioSystem = new System.Windows.Forms.RadioButton();
 			this.label12 = new System.Windows.Forms.Label();
 			this.label11 = new System.Windows.Forms.Label();
@@ -45,6 +46,7 @@ namespace CSharpExample
 			((System.ComponentModel.ISupportInitialize)(this.pictureBox1)).BeginInit();
 			this.groupBox1.SuspendLayout();
 			this.groupBox2.SuspendLayout();
+			this.groupBox3.SuspendLayout();
 			((System.ComponentModel.ISupportInitialize)(this.axRunServiceAx1)).BeginInit();
 			this.SuspendLayout();
 			// 
@@ -159,6 +161,23 @@ namespace CSharpExample
 			this.comboBox1.Size = new System.Drawing.Size(88, 21);
 			this.comboBox1.TabIndex = 18;
 			this.comboBox1.SelectedIndexChanged += new System.EventHandler(this.comboBox1_SelectedIndexChanged);
+			// 
+			// groupBox3
+			// 
+			this.groupBox3.Controls.Add(this.tbPassw);
+			this.groupBox3.Controls.Add(this.tbUserName);
+			this.groupBox3.Controls.Add(this.tbConfirm);
+			this.groupBox3.Controls.Add(this.labelConfirm);
+			this.groupBox3.Controls.Add(this.labelPassw);
+			this.groupBox3.Controls.Add(this.labelUserName);
+			this.groupBox3.Controls.Add(this.radioUser);
+			this.groupBox3.Controls.Add(this.radioSystem);
+			this.groupBox3.Controls.Add(this.label12);
+			this.groupBox3.Location = new System.Drawing.Point(8, 184);
+			this.groupBox3.Name = "groupBox3";
+			this.groupBox3.Size = new System.Drawing.Size(216, 128);
+			this.groupBox3.TabIndex = 19;
+			this.groupBox3.TabStop = false;
 			// 
 			// radioSystem
 			// 
@@ -320,24 +339,15 @@ namespace CSharpExample
 			// 
 			this.AutoScaleBaseSize = new System.Drawing.Size(5, 13);
 			this.ClientSize = new System.Drawing.Size(430, 402);
-			this.Controls.Add(this.groupBox1);
 			this.Controls.Add(this.pictureBox1);
 			this.Controls.Add(this.buttonInstall);
 			this.Controls.Add(this.tbDescription);
 			this.Controls.Add(this.tbDisplayName);
 			this.Controls.Add(this.tbServiceName);
 			this.Controls.Add(this.comboBox1);
-			this.Controls.Add(this.label12);
+			this.Controls.Add(this.groupBox3);
 			this.Controls.Add(this.tbDepends);
 			this.Controls.Add(this.tbOrder);
-			this.Controls.Add(this.tbPassw);
-			this.Controls.Add(this.tbUserName);
-			this.Controls.Add(this.tbConfirm);
-			this.Controls.Add(this.labelConfirm);
-			this.Controls.Add(this.labelPassw);
-			this.Controls.Add(this.labelUserName);
-			this.Controls.Add(this.radioUser);
-			this.Controls.Add(this.radioSystem);
 			this.Controls.Add(this.checkBoxInteract);
 			this.Controls.Add(this.buttonRun);
 			this.Controls.Add(this.label11);
@@ -346,6 +356,7 @@ namespace CSharpExample
 			this.Controls.Add(this.label5);
 			this.Controls.Add(this.label4);
 			this.Controls.Add(this.axRunServiceAx1);
+			this.Controls.Add(this.groupBox1);
 			this.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow;
 			this.Name = "Form1";
 			this.Text = "Service sample";
@@ -353,6 +364,7 @@ namespace CSharpExample
 			((System.ComponentModel.ISupportInitialize)(this.pictureBox1)).EndInit();
 			this.groupBox1.ResumeLayout(false);
 			this.groupBox2.ResumeLayout(false);
+			this.groupBox3.ResumeLayout(false);
 			((System.ComponentModel.ISupportInitialize)(this.axRunServiceAx1)).EndInit();
 			this.ResumeLayout(false);
 

@@ -67,6 +67,7 @@ Partial Class Form1
         Me.Label7 = New System.Windows.Forms.Label()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.RadioSystem = New System.Windows.Forms.RadioButton()
         Me.Label12 = New System.Windows.Forms.Label()
         Me.Label11 = New System.Windows.Forms.Label()
@@ -88,6 +89,7 @@ Partial Class Form1
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
+        Me.GroupBox3.SuspendLayout()
         CType(Me.AxRunServiceAx1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -198,6 +200,23 @@ Partial Class Form1
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(88, 21)
         Me.ComboBox1.TabIndex = 18
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.Controls.Add(Me.tbPassw)
+        Me.GroupBox3.Controls.Add(Me.tbUserName)
+        Me.GroupBox3.Controls.Add(Me.tbConfirm)
+        Me.GroupBox3.Controls.Add(Me.LabelConfirm)
+        Me.GroupBox3.Controls.Add(Me.LabelPassw)
+        Me.GroupBox3.Controls.Add(Me.LabelUserName)
+        Me.GroupBox3.Controls.Add(Me.RadioUser)
+        Me.GroupBox3.Controls.Add(Me.RadioSystem)
+        Me.GroupBox3.Controls.Add(Me.Label12)
+        Me.GroupBox3.Location = New System.Drawing.Point(8, 184)
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.Size = New System.Drawing.Size(216, 128)
+        Me.GroupBox3.TabIndex = 19
+        Me.GroupBox3.TabStop = False
         '
         'RadioSystem
         '
@@ -350,24 +369,15 @@ Partial Class Form1
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(430, 402)
-        Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.ButtonInstall)
         Me.Controls.Add(Me.tbDescription)
         Me.Controls.Add(Me.tbDisplayName)
         Me.Controls.Add(Me.tbServiceName)
         Me.Controls.Add(Me.ComboBox1)
-        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.GroupBox3)
         Me.Controls.Add(Me.tbDepends)
         Me.Controls.Add(Me.tbOrder)
-        Me.Controls.Add(Me.tbPassw)
-        Me.Controls.Add(Me.tbUserName)
-        Me.Controls.Add(Me.tbConfirm)
-        Me.Controls.Add(Me.LabelConfirm)
-        Me.Controls.Add(Me.LabelPassw)
-        Me.Controls.Add(Me.LabelUserName)
-        Me.Controls.Add(Me.RadioUser)
-        Me.Controls.Add(Me.RadioSystem)
         Me.Controls.Add(Me.CheckBoxInteract)
         Me.Controls.Add(Me.ButtonRun)
         Me.Controls.Add(Me.Label11)
@@ -376,12 +386,14 @@ Partial Class Form1
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.AxRunServiceAx1)
+        Me.Controls.Add(Me.GroupBox1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "Form1"
         Me.Text = "Service sample"
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox3.ResumeLayout(False)
         CType(Me.AxRunServiceAx1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
+using System.Drawing;
 using System.IO;
 using System.Reflection;
 using System.Threading;
@@ -84,6 +85,26 @@ namespace CSharpTests
                 button.PerformClick();
             }
             return message;
+        }
+
+        [Fact]
+        public void ShowsEveryFieldChoiceAndButtonOnTop()
+        {
+            Form1 form = Open();
+            Stack<Control> controls = new Stack<Control>(new Control[] { form });
+            while (controls.Count > 0)
+            {
+                Control control = controls.Pop();
+                foreach (Control child in control.Controls)
+                    controls.Push(child);
+                if (!(control is TextBoxBase || control is ButtonBase || control is ComboBox))
+                    continue;
+                Point centre = control.PointToScreen(new Point(control.Width / 2, control.Height / 2));
+                Control top = form;
+                for (Control under = form; under != null && top != control; under = top.GetChildAtPoint(top.PointToClient(centre), GetChildAtPointSkip.Invisible))
+                    top = under;
+                Assert.Equal(control.Name, top.Name);
+            }
         }
 
         [Fact]

@@ -1,4 +1,5 @@
 Imports System.Collections.Generic
+Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
@@ -73,6 +74,29 @@ Public Class Form1Tests
         End Using
         Return message
     End Function
+
+    <Fact>
+    Public Sub ShowsEveryFieldChoiceAndButtonOnTop()
+        Dim form As Form1 = Open()
+        Dim controls As New Stack(Of Control)
+        controls.Push(form)
+        While controls.Count > 0
+            Dim control As Control = controls.Pop()
+            For Each child As Control In control.Controls
+                controls.Push(child)
+            Next
+            If TypeOf control Is TextBoxBase Or TypeOf control Is ButtonBase Or TypeOf control Is ComboBox Then
+                Dim centre As Point = control.PointToScreen(New Point(control.Width \ 2, control.Height \ 2))
+                Dim top As Control = form
+                Dim under As Control = form
+                While under IsNot Nothing And top IsNot control
+                    top = under
+                    under = top.GetChildAtPoint(top.PointToClient(centre), GetChildAtPointSkip.Invisible)
+                End While
+                Assert.Equal(control.Name, top.Name)
+            End If
+        End While
+    End Sub
 
     <Fact>
     Public Sub InstallsAsLocalSystemAndShowsTheSettingsWhenOpenedAgain()
