@@ -218,6 +218,8 @@ namespace CSharpExample
 						{
 						    axRunServiceAx1.ServiceStartName = tbUserName.Text;
 						    axRunServiceAx1.Password = tbPassw.Text;
+						    // The service manager allows desktop interaction with Local System only.
+						    checkBoxInteract.Checked = false;
 						}
 						else
 						{

@@ -143,6 +143,8 @@ Public Class Form1
                     If (tbPassw.Text = tbConfirm.Text) Then
                         AxRunServiceAx1.ServiceStartName = tbUserName.Text
                         AxRunServiceAx1.Password = tbPassw.Text
+                        ' The service manager allows desktop interaction with Local System only.
+                        CheckBoxInteract.Checked = False
                     Else
                         MessageBox.Show("Password does not match! Make sure that the confirmation password matches the password.", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub

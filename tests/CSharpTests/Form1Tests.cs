@@ -136,6 +136,7 @@ namespace CSharpTests
         public void InstallsUnderAUserAccount()
         {
             Form1 form = Open();
+            Find<CheckBox>(form, "checkBoxInteract").Checked = true;
             Find<RadioButton>(form, "radioUser").Checked = true;
             Find<TextBox>(form, "tbUserName").Text = "serviceuser";
             Find<TextBox>(form, "tbPassw").Text = "secret";
@@ -144,7 +145,9 @@ namespace CSharpTests
             Assert.Equal("Uninstall service", Find<Button>(form, "buttonInstall").Text);
             Assert.False(Find<TextBox>(form, "tbUserName").Enabled);
 
-            Assert.Equal("serviceuser", Find<AxRunServiceAx>(Open(), "axRunServiceAx1").ServiceStartName);
+            AxRunServiceAx installed = Find<AxRunServiceAx>(Open(), "axRunServiceAx1");
+            Assert.Equal("serviceuser", installed.ServiceStartName);
+            Assert.False(installed.InteractWithDesktop);
         }
 
         [Fact]

@@ -125,6 +125,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub InstallsUnderAUserAccount()
         Dim form As Form1 = Open()
+        Find(Of CheckBox)(form, "CheckBoxInteract").Checked = True
         Find(Of RadioButton)(form, "RadioUser").Checked = True
         Find(Of TextBox)(form, "tbUserName").Text = "serviceuser"
         Find(Of TextBox)(form, "tbPassw").Text = "secret"
@@ -133,7 +134,9 @@ Public Class Form1Tests
         Assert.Equal("Uninstall service", Find(Of Button)(form, "ButtonInstall").Text)
         Assert.False(Find(Of TextBox)(form, "tbUserName").Enabled)
 
-        Assert.Equal("serviceuser", Find(Of AxRunServiceAx)(Open(), "AxRunServiceAx1").ServiceStartName)
+        Dim installed As AxRunServiceAx = Find(Of AxRunServiceAx)(Open(), "AxRunServiceAx1")
+        Assert.Equal("serviceuser", installed.ServiceStartName)
+        Assert.False(installed.InteractWithDesktop)
     End Sub
 
     <Fact>
