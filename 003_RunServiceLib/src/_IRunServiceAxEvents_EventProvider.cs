@@ -63,7 +63,7 @@ namespace RunServiceLib
 			lock( this )
 			{
 				// first, find the sink associated to the specified handler
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				// The count is read before RemoveAt. The loop breaks right after a removal, so the
 				// stale count is never used to index the shorter list.
 				for (int index=0; index < count; index++)
@@ -115,7 +115,7 @@ namespace RunServiceLib
 			lock( this )
 			{
 				// first, find the sink associated to the specified handler
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index=0; index < count; index++)
 				{
 					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -163,7 +163,7 @@ namespace RunServiceLib
 			lock( this )
 			{
 				// first, find the sink associated to the specified handler
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index=0; index < count; index++)
 				{
 					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -211,7 +211,7 @@ namespace RunServiceLib
 			lock( this )
 			{
 				// first, find the sink associated to the specified handler
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index=0; index < count; index++)
 				{
 					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -259,7 +259,7 @@ namespace RunServiceLib
 			lock( this )
 			{
 				// first, find the sink associated to the specified handler
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index=0; index < count; index++)
 				{
 					_IRunServiceAxEvents_SinkHelper helper = (_IRunServiceAxEvents_SinkHelper) m_aEventSinkHelpers[index];

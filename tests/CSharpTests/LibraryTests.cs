@@ -73,6 +73,9 @@ namespace CSharpTests
             Type providerType = typeof(_IRunServiceAxEvents_Event).GetCustomAttribute<ComEventInterfaceAttribute>().EventProvider;
             _IRunServiceAxEvents_Event events = (_IRunServiceAxEvents_Event)Activator.CreateInstance(providerType, component);
 
+            // Removing a handler that was never added does nothing.
+            events.OnServicePause -= () => { };
+
             int starts = 0;
             string user = null;
             _IRunServiceAxEvents_OnServiceStartEventHandler onStart = () => starts++;
