@@ -137,7 +137,7 @@ namespace CSharpExample
 		{
 			// Combo index 0..2 maps to start type 2..4: index 0 gives 2 (auto start), 1 gives 3
 			// (demand start), 2 gives 4 (disabled).
-			axRunServiceAx1.StartType = comboBox1.SelectedIndex + 2; // index from 2
+			axRunServiceAx1.StartType = comboBox1.SelectedIndex + RSAConst.RSA_SERVICE_AUTO_START; // index from 2
 		}
 
 		private void tbOrder_TextChanged(object sender, System.EventArgs e)
@@ -188,7 +188,7 @@ namespace CSharpExample
 				tbDescription.Text = axRunServiceAx1.Description;
 				// Inverse of the offset in comboBox1_SelectedIndexChanged, so a stored start type
 				// of 3 selects index 1.
-				comboBox1.SelectedIndex = axRunServiceAx1.StartType - 2; // index from 0
+				comboBox1.SelectedIndex = axRunServiceAx1.StartType - RSAConst.RSA_SERVICE_AUTO_START; // index from 0
 				tbOrder.Text = axRunServiceAx1.LoadOrderGroup;
 				tbDepends.Text = axRunServiceAx1.Dependencies;
 			}
