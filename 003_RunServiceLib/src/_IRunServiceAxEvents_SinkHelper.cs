@@ -46,10 +46,10 @@ namespace RunServiceLib
         /// <summary>
         /// Parameters arrive as EventCode then SubCode and are passed on in that order.
         /// </summary>
-        public void OnUserEvent(int a, int b)
+        public void OnUserEvent(int EventCode, int SubCode)
         {
             if (m_OnUserEventDelegate != null)
-                m_OnUserEventDelegate(a, b);
+                m_OnUserEventDelegate(EventCode, SubCode);
         }
 
         public void OnServicePause()
