@@ -19,13 +19,10 @@ namespace RunServiceLib
 
 		private void Init()
 		{
-			UCOMIConnectionPoint pCP = null;
-			Guid IID__IRunServiceAxEvents = new Guid(0x5837cf10, 0x993a, 0x4e9d, 0x86, 0x1c, 0xaa, 0x25, 0xa6, 0xe4, 0xb7, 0xd2);
+			Guid IID__IRunServiceAxEvents = typeof(_IRunServiceAxEvents).GUID;
 			// The connection point is looked up only on the first add, or on the first add after
 			// the last handler was removed.
-			m_ConnectionPointContainer.FindConnectionPoint(ref IID__IRunServiceAxEvents, out pCP);
-  
-			m_ConnectionPoint = pCP;
+			m_ConnectionPointContainer.FindConnectionPoint(ref IID__IRunServiceAxEvents, out m_ConnectionPoint);
 
 			// Init runs only when there is no connection point, so a fresh list here never
 			// discards live helpers.
@@ -45,14 +42,12 @@ namespace RunServiceLib
 
 				// Note : We need this helper object to keep track of cookies
 				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
-				int cookie = 0;
 
 				// Each handler gets its own registration with the component. The cookie returned
 				// here is the only way to cancel that registration later.
-				m_ConnectionPoint.Advise(helper, out cookie);
 				// Removal finds the helper by its delegate and then needs this cookie for
 				// Unadvise, so the cookie is stored on the helper.
-				helper.m_dwCookie = cookie;
+				m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
 				helper.m_OnServiceStartDelegate  = handler;
 				m_aEventSinkHelpers.Add(helper);
 			}			
@@ -101,10 +96,8 @@ namespace RunServiceLib
 
 				// Note : We need this helper object to keep track of cookies
 				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
-				int cookie = 0;
 
-				m_ConnectionPoint.Advise(helper, out cookie);
-				helper.m_dwCookie = cookie;
+				m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
 				helper.m_OnServiceStopDelegate  = handler;
 				m_aEventSinkHelpers.Add(helper);
 			}			
@@ -149,10 +142,8 @@ namespace RunServiceLib
 
 				// Note : We need this helper object to keep track of cookies
 				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
-				int cookie = 0;
 
-				m_ConnectionPoint.Advise(helper, out cookie);
-				helper.m_dwCookie = cookie;
+				m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
 				helper.m_OnParamChangeDelegate  = handler;
 				m_aEventSinkHelpers.Add(helper);
 			}			
@@ -197,10 +188,8 @@ namespace RunServiceLib
 
 				// Note : We need this helper object to keep track of cookies
 				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
-				int cookie = 0;
 
-				m_ConnectionPoint.Advise(helper, out cookie);
-				helper.m_dwCookie = cookie;
+				m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
 				helper.m_OnUserEventDelegate  = handler;
 				m_aEventSinkHelpers.Add(helper);
 			}			
@@ -245,10 +234,8 @@ namespace RunServiceLib
 
 				// Note : We need this helper object to keep track of cookies
 				_IRunServiceAxEvents_SinkHelper helper = new _IRunServiceAxEvents_SinkHelper();
-				int cookie = 0;
 
-				m_ConnectionPoint.Advise(helper, out cookie);
-				helper.m_dwCookie = cookie;
+				m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
 				helper.m_OnServicePauseDelegate  = handler;
 				m_aEventSinkHelpers.Add(helper);
 			}			
